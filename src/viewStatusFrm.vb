@@ -1,0 +1,3 @@
+Public Class viewStatusFrm
+
+End Class
