@@ -72,6 +72,8 @@ Public Class mainFrm
                 ' refresh_err is reset after each success or skip, so it counts failures for the
                 ' current link only. On the third failure the link is skipped and keeps its red
                 ' error text.
+                Me.AppendTextList(listLinks, ex.Message & ": Reloading ", next_site_ctr, 1)
+                Me.ColorList(listLinks, next_site_ctr, Color.Red)
                 If refresh_err = 3 Then
                     next_site_ctr += 1
                     refresh_err = 0
@@ -86,8 +88,6 @@ Public Class mainFrm
                         MsgBox("Done.", 64 + 0, "Message")
                     End If
                 Else
-                    Me.AppendTextList(listLinks, ex.Message & ": Reloading ", next_site_ctr, 1)
-                    Me.ColorList(listLinks, next_site_ctr, Color.Red)
                     Call start_search()
                 End If
             End Try
