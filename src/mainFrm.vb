@@ -106,12 +106,12 @@ Public Class mainFrm
     End Sub
     ''' <summary>
     ''' The worker thread calls this, so the call is marshalled to the UI thread with a blocking
-    ''' Invoke.
+    ''' Invoke. A row that New Links has cleared meanwhile is skipped.
     ''' </summary>
     Private Sub AppendTextList(listView As ListView, txt As String, index As Integer, sub_index As Integer)
         If listView.InvokeRequired Then
             listView.Invoke(New AppendTextListDelegate(AddressOf AppendTextList), listView, txt, index, sub_index)
-        Else
+        ElseIf index < listView.Items.Count Then
             listView.Items(index).SubItems(sub_index).Text = txt
             listView.Items(index).EnsureVisible()
         End If
@@ -122,7 +122,7 @@ Public Class mainFrm
     Private Sub ColorList(listView As ListView, index As Integer, color As Color)
         If listView.InvokeRequired Then
             listView.Invoke(New ColorListDelegate(AddressOf ColorList), listView, index, color)
-        Else
+        ElseIf index < listView.Items.Count Then
             listView.Items(index).BackColor = color
         End If
     End Sub
@@ -264,6 +264,7 @@ Public Class mainFrm
         next_site_ctr = 0
         ' Clearing search_bool makes a running search stop before its next request.
         search_bool = False
+        progval = 0
         ToolStripProgressBar1.Value = 0
     End Sub
 
