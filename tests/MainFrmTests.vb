@@ -105,6 +105,17 @@ Public Class MainFrmTests
         Return url
     End Function
 
+    ' Searches the pages of Serve() for "needle" and answers the "Done." box at the end.
+    Private Function SearchUntilDone(ParamArray pages() As String) As String
+        Dim url = Serve()
+        AddRows(pages.Select(Function(page) url & page).ToArray())
+        f.txtSearch.Text = "needle"
+        Answer(Press("OK"))
+        f.btnStart.PerformClick()
+        WaitFor(Function() shown.Count = 1)
+        Return url
+    End Function
+
     <Fact>
     Public Sub StartOpensMainFrm()
         Assert.Same(GetType(mainFrm), GetType(mainFrm).Assembly.EntryPoint.DeclaringType)
@@ -197,12 +208,7 @@ Public Class MainFrmTests
 
     <Fact>
     Public Sub SearchMarksEachPageAndCounts()
-        Dim url = Serve()
-        AddRows(url & "yes", url & "no")
-        f.txtSearch.Text = "needle"
-        Answer(Press("OK"))
-        f.btnStart.PerformClick()
-        WaitFor(Function() shown.Count = 1)
+        Dim url = SearchUntilDone("yes", "no")
         WaitFor(Function() f.btnStart.Text = "Start Searching")
         Assert.Equal({url & "yes|Yes", url & "no|No"}, Rows())
         Assert.Equal({Color.Green, Color.Red}, f.listLinks.Items.Cast(Of ListViewItem).Select(Function(r) r.BackColor))
@@ -228,12 +234,7 @@ Public Class MainFrmTests
 
     <Fact>
     Public Sub AFailingLinkIsRetriedThenSkippedWithItsError()
-        Dim url = Serve()
-        AddRows(url & "gone", url & "yes")
-        f.txtSearch.Text = "needle"
-        Answer(Press("OK"))
-        f.btnStart.PerformClick()
-        WaitFor(Function() shown.Count = 1)
+        Dim url = SearchUntilDone("gone", "yes")
         Assert.Equal(4, served)
         Assert.EndsWith("(404) Not Found.: Reloading ", Rows()(0))
         Assert.Equal(Color.Red, f.listLinks.Items(0).BackColor)
