@@ -68,6 +68,8 @@ Public Class mainFrm
                     MsgBox("Done.", 64 + 0, "Message")
                 End If
             Catch ex As Exception
+                ' A worker that a new search has aborted leaves the rows and counters to it.
+                If Thread.CurrentThread IsNot first_worker Then Exit Sub
                 refresh_err += 1
                 ' refresh_err is reset after each success or skip, so it counts failures for the
                 ' current link only. On the third failure the link is skipped and keeps its red
@@ -205,10 +207,11 @@ Public Class mainFrm
                 sitelist.Add(listLinks.Items(i).SubItems(0).Text)
                 listLinks.Items(i).BackColor = Color.White
             Next
+            Dim last_worker As System.Threading.Thread = first_worker
             first_worker = New System.Threading.Thread(AddressOf start_search)
             first_worker.IsBackground = True
-            If first_worker.IsAlive = True Then
-                first_worker.Abort()
+            If last_worker IsNot Nothing AndAlso last_worker.IsAlive = True Then
+                last_worker.Abort()
             End If
             first_worker.Start()
         ElseIf btnStart.Text = "Stop Searching" Then

@@ -230,6 +230,17 @@ Public Class MainFrmTests
         Pump(0.5)
         Assert.Equal(1, served)
         Assert.Equal("Start Searching", f.btnStart.Text)
+        ' Started again while the stopped search still waits on its page, only the new search
+        ' goes on, and it ends with one "Done." box.
+        Answer(Press("OK"))
+        f.btnStart.PerformClick()
+        WaitFor(Function() served = 2)
+        f.btnStart.PerformClick()
+        f.btnStart.PerformClick()
+        WaitFor(Function() shown.Count = 1)
+        Pump(1)
+        Assert.Same(f, Application.OpenForms(Application.OpenForms.Count - 1))
+        Assert.Equal({url & "slow|Yes", url & "yes|Yes"}, Rows())
     End Sub
 
     <Fact>
