@@ -194,7 +194,7 @@ Public Class mainFrm
     End Sub
 
     Private Sub btnStart_Click(sender As Object, e As EventArgs) Handles btnStart.Click
-        If btnStart.Text = "Start Searching" Then
+        If btnStart.Text = "Start Searching" AndAlso listLinks.Items.Count > 0 Then
             ' The URLs are copied into sitelist, so the worker reads this snapshot while still
             ' addressing rows by index.
             max_list = listLinks.Items.Count

@@ -208,6 +208,9 @@ Public Class MainFrmTests
 
     <Fact>
     Public Sub SearchMarksEachPageAndCounts()
+        ' With no links, Start begins no search.
+        f.btnStart.PerformClick()
+        Assert.Equal("Start Searching", f.btnStart.Text)
         Dim url = SearchUntilDone("yes", "no")
         WaitFor(Function() f.btnStart.Text = "Start Searching")
         Assert.Equal({url & "yes|Yes", url & "no|No"}, Rows())
