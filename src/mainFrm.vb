@@ -34,9 +34,9 @@ Public Class mainFrm
                 postReq.Referer = sitelist(next_site_ctr)
                 postReq.UserAgent = "Mozilla/5.0 (Windows; U; Windows NT 6.1; ru; rv:1.9.2.3) Gecko/20100401 Firefox/4.0 (.NET CLR 3.5.30729)"
                 ' The response body is read in full before searching.
-                Dim writeStream = New StreamReader(postReq.GetResponse().GetResponseStream())
-                thepage = writeStream.ReadToEnd()
-                writeStream.Close()
+                Using writeStream = New StreamReader(postReq.GetResponse().GetResponseStream())
+                    thepage = writeStream.ReadToEnd()
+                End Using
 
                 ' String.Contains is an ordinal, case-sensitive match on the raw page text.
                 If thepage.Contains(search_str) = True Then
@@ -278,15 +278,15 @@ Public Class mainFrm
             FilePath = SaveFileDialog1.FileName
             If Result = DialogResult.OK Then
                 File.Create(FilePath).Dispose()
-                Dim writer As New StreamWriter(FilePath)
-                For i As Integer = 0 To listLinks.Items.Count - 1
-                    ' One URL per line, which is the format Open Links reads back.
-                    writer.WriteLine(listLinks.Items(i).SubItems(0).Text)
-                Next
-                writer.Dispose()
-                writer.Close()
+                Using writer As New StreamWriter(FilePath)
+                    For i As Integer = 0 To listLinks.Items.Count - 1
+                        ' One URL per line, which is the format Open Links reads back.
+                        writer.WriteLine(listLinks.Items(i).SubItems(0).Text)
+                    Next
+                End Using
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
