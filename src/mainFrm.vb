@@ -63,9 +63,8 @@ Public Class mainFrm
                 Else
                     search_bool = False
                     My.Computer.Audio.Play("diagnostic.wav")
-                    ' 64 is the Information icon. The box is shown from the worker thread and
-                    ' holds it until it is closed.
-                    MsgBox("Done.", 64 + 0, "Message")
+                    ' The box is shown from the worker thread and holds it until it is closed.
+                    MsgBox("Done.", MsgBoxStyle.Information, "Message")
                 End If
             Catch ex As Exception
                 ' A worker that a new search has aborted leaves the rows and counters to it.
@@ -87,7 +86,7 @@ Public Class mainFrm
                     Else
                         search_bool = False
                         My.Computer.Audio.Play("diagnostic.wav")
-                        MsgBox("Done.", 64 + 0, "Message")
+                        MsgBox("Done.", MsgBoxStyle.Information, "Message")
                     End If
                 Else
                     Call start_search()
@@ -170,8 +169,7 @@ Public Class mainFrm
 
     Private Sub RemoveToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RemoveToolStripMenuItem.Click
         If listLinks.SelectedIndices.Count > 0 Then
-            ' 4 is the Yes/No button style.
-            Dim msgdel As MsgBoxResult = MsgBox("Delete Link?", 4 + 0, "Message")
+            Dim msgdel As MsgBoxResult = MsgBox("Delete Link?", MsgBoxStyle.YesNo, "Message")
             If msgdel = MsgBoxResult.Yes Then
                 ' Only the first selected row is removed.
                 listLinks.Items(listLinks.SelectedItems(0).Index).Remove()
