@@ -133,21 +133,12 @@ Public Class mainFrm
     ''' </summary>
     Public Function check_same(ByVal str As String) As Boolean
         Try
-            Dim simi_count As Integer = 0
             For i As Integer = 0 To listLinks.Items.Count - 1
                 If listLinks.Items(i).SubItems(0).Text = str Then
                     Return True
-                    Exit Function
-                Else
-                    simi_count += 1
                 End If
             Next
-            ' Reaching this point means no row matched, so simi_count equals the item count.
-            If simi_count = listLinks.Items.Count Then
-                Return False
-            Else
-                Return True
-            End If
+            Return False
         Catch ex As Exception
             Return False
         End Try
