@@ -3,7 +3,7 @@ Imports System.Net
 Imports System.Threading
 Public Class mainFrm
     Dim logincookie As CookieContainer
-    Dim postReq As HttpWebRequest
+    Dim pageReq As HttpWebRequest
     Dim postresponse As HttpWebResponse
     Dim first_worker As System.Threading.Thread
     Dim thepage As String = ""
@@ -25,17 +25,17 @@ Public Class mainFrm
             Try
                 Me.AppendTextList(listLinks, "Searching In :" & sitelist(next_site_ctr), next_site_ctr, 1)
                 Me.ColorList(listLinks, next_site_ctr, Color.Orange)
-                postReq = CType(WebRequest.Create(sitelist(next_site_ctr)), HttpWebRequest)
-                postReq.Method = "GET"
-                postReq.KeepAlive = False
-                postReq.Timeout = system_timeout
-                postReq.Credentials = CredentialCache.DefaultCredentials
-                postReq.ContentType = "application/x-www-form-urlencoded"
-                postReq.Referer = sitelist(next_site_ctr)
-                postReq.UserAgent = "Mozilla/5.0 (Windows; U; Windows NT 6.1; ru; rv:1.9.2.3) Gecko/20100401 Firefox/4.0 (.NET CLR 3.5.30729)"
+                pageReq = CType(WebRequest.Create(sitelist(next_site_ctr)), HttpWebRequest)
+                pageReq.Method = "GET"
+                pageReq.KeepAlive = False
+                pageReq.Timeout = system_timeout
+                pageReq.Credentials = CredentialCache.DefaultCredentials
+                pageReq.ContentType = "application/x-www-form-urlencoded"
+                pageReq.Referer = sitelist(next_site_ctr)
+                pageReq.UserAgent = "Mozilla/5.0 (Windows; U; Windows NT 6.1; ru; rv:1.9.2.3) Gecko/20100401 Firefox/4.0 (.NET CLR 3.5.30729)"
                 ' The response body is read in full before searching.
-                Using writeStream = New StreamReader(postReq.GetResponse().GetResponseStream())
-                    thepage = writeStream.ReadToEnd()
+                Using reader = New StreamReader(pageReq.GetResponse().GetResponseStream())
+                    thepage = reader.ReadToEnd()
                 End Using
 
                 ' String.Contains is an ordinal, case-sensitive match on the raw page text.
