@@ -5,7 +5,7 @@ Public Class mainFrm
     Dim logincookie As CookieContainer
     Dim pageReq As HttpWebRequest
     Dim postresponse As HttpWebResponse
-    Dim first_worker As System.Threading.Thread
+    Dim search_worker As System.Threading.Thread
     Dim thepage As String = ""
     Dim system_timeout As Integer = 20000
     Dim search_bool As Boolean = False
@@ -68,7 +68,7 @@ Public Class mainFrm
                 End If
             Catch ex As Exception
                 ' A worker that a new search has aborted leaves the rows and counters to it.
-                If Thread.CurrentThread IsNot first_worker Then Exit Sub
+                If Thread.CurrentThread IsNot search_worker Then Exit Sub
                 refresh_err += 1
                 ' refresh_err is reset after each success or skip, so it counts failures for the
                 ' current link only. On the third failure the link is skipped and keeps its red
@@ -196,13 +196,13 @@ Public Class mainFrm
                 sitelist.Add(listLinks.Items(i).SubItems(0).Text)
                 listLinks.Items(i).BackColor = Color.White
             Next
-            Dim last_worker As System.Threading.Thread = first_worker
-            first_worker = New System.Threading.Thread(AddressOf start_search)
-            first_worker.IsBackground = True
-            If last_worker IsNot Nothing AndAlso last_worker.IsAlive = True Then
-                last_worker.Abort()
+            Dim previous_worker As System.Threading.Thread = search_worker
+            search_worker = New System.Threading.Thread(AddressOf start_search)
+            search_worker.IsBackground = True
+            If previous_worker IsNot Nothing AndAlso previous_worker.IsAlive = True Then
+                previous_worker.Abort()
             End If
-            first_worker.Start()
+            search_worker.Start()
         ElseIf btnStart.Text = "Stop Searching" Then
             btnStart.Text = "Start Searching"
             search_bool = False
