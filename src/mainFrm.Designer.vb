@@ -25,7 +25,7 @@ Partial Class mainFrm
         Me.components = New System.ComponentModel.Container()
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.FileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.AddLinksToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.NewLinksToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpenLinksToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SaveLinksToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ViewWebsiteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -63,16 +63,16 @@ Partial Class mainFrm
         '
         'FileToolStripMenuItem
         '
-        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddLinksToolStripMenuItem, Me.OpenLinksToolStripMenuItem, Me.SaveLinksToolStripMenuItem})
+        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewLinksToolStripMenuItem, Me.OpenLinksToolStripMenuItem, Me.SaveLinksToolStripMenuItem})
         Me.FileToolStripMenuItem.Name = "FileToolStripMenuItem"
         Me.FileToolStripMenuItem.Size = New System.Drawing.Size(37, 20)
         Me.FileToolStripMenuItem.Text = "File"
         '
-        'AddLinksToolStripMenuItem
+        'NewLinksToolStripMenuItem
         '
-        Me.AddLinksToolStripMenuItem.Name = "AddLinksToolStripMenuItem"
-        Me.AddLinksToolStripMenuItem.Size = New System.Drawing.Size(133, 22)
-        Me.AddLinksToolStripMenuItem.Text = "New Links"
+        Me.NewLinksToolStripMenuItem.Name = "NewLinksToolStripMenuItem"
+        Me.NewLinksToolStripMenuItem.Size = New System.Drawing.Size(133, 22)
+        Me.NewLinksToolStripMenuItem.Text = "New Links"
         '
         'OpenLinksToolStripMenuItem
         '
@@ -238,7 +238,7 @@ Partial Class mainFrm
     End Sub
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents AddLinksToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewLinksToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpenLinksToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SaveLinksToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LinksToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -250,7 +250,7 @@ Public Class mainFrm
         End Try
     End Sub
 
-    Private Sub AddLinksToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddLinksToolStripMenuItem.Click
+    Private Sub NewLinksToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NewLinksToolStripMenuItem.Click
         listLinks.Items.Clear()
         txtSearch.Clear()
         next_site_ctr = 0

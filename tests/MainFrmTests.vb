@@ -173,7 +173,7 @@ Public Class MainFrmTests
         f.txtSearch.Text = "needle"
         f.btnStart.PerformClick()
         WaitFor(Function() served = 1)
-        f.AddLinksToolStripMenuItem.PerformClick()
+        f.NewLinksToolStripMenuItem.PerformClick()
         Assert.Empty(f.listLinks.Items)
         Assert.Equal("", f.txtSearch.Text)
         ' The page in flight still answers and counts, though its row is gone; the search asks
@@ -182,7 +182,7 @@ Public Class MainFrmTests
         Assert.Equal(1, served)
         Assert.Equal(50, f.ToolStripProgressBar1.Value)
         Assert.Equal("Start Searching", f.btnStart.Text)
-        f.AddLinksToolStripMenuItem.PerformClick()
+        f.NewLinksToolStripMenuItem.PerformClick()
         Pump(0.5)
         Assert.Equal(0, f.ToolStripProgressBar1.Value)
     End Sub
